@@ -458,7 +458,7 @@ Public Class Calendar
                     ' The hour and minute come from the note but the date is today's. The check
                     ' below also requires the shown year, month and day to equal that date, so the
                     ' beep can only fire while today is the selected day. With "14:30" and a timer
-                    ' of "10", prevDate is 14:20 and the beep sounds during that minute.
+                    ' of "10", prevDate is 14:20 and the beep sounds during that minute of that hour.
                     Dim nextDate As New Date(timeNow.Year, timeNow.Month, timeNow.Day, _
                                CInt(Mid(nextKey, 9, 2)), CInt(Mid(nextKey, 11, 2)), 0)
                     ' Val gives 0 for an empty timer, so the beep then falls on the note's own
@@ -466,7 +466,7 @@ Public Class Calendar
                     Dim minutePrevSetting As Integer = CInt(Val(cboタイマー.Text))
                     Dim prevDate As Date = nextDate.AddMinutes(-minutePrevSetting)
                     If prevDate.Year = CurrentYear And prevDate.Month = currentMonth And _
-                        prevDate.Day = currentDay And prevDate.Hour = Mid(nextKey, 9, 2) _
+                        prevDate.Day = currentDay And prevDate.Hour = timeNow.Hour _
                         And prevDate.Minute = minuteNow Then
                         ' isBeep stops repeat beeps on later ticks. It is cleared only when the
                         ' note text becomes shorter than 11 characters.
@@ -506,9 +506,11 @@ Public Class Calendar
             EditDiary()
         Else
             QuitDiary()
+            ' Saving shrinks the form back to the calendar-only size. UpdateCalendar there resets
+            ' the day colours, so the month's notes colour their days again.
+            cmd閉じる_Click(sender, e)
+            PickupFromTable()
         End If
-        ' Both starting an edit and saving shrink the form back to the calendar-only size.
-        cmd閉じる_Click(sender, e)
     End Sub
 
     'hashtableにファイルの読み込み
@@ -585,8 +587,8 @@ Public Class Calendar
 
         '出勤の時、ラベル色を青く表示
         Dim k As Integer
-        For k = 10 To 41
-            tmpkeyString = CurrentYear.ToString("0000") + currentMonth.ToString("00") + CStr(k)
+        For k = 1 To 41
+            tmpkeyString = CurrentYear.ToString("0000") + currentMonth.ToString("00") + k.ToString("00")
             If hashTable.Item(tmpkeyString) Like "*出勤" Then lblDays(k + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
         Next k
     End Sub
@@ -648,13 +650,13 @@ Public Class Calendar
         Else
             Dim tempText As String
             If cboタイマー.Text <> "" Then
-                ' Line breaks become tabs so the entry fits on one line of the file. The timer
-                ' minutes are appended with no separator, and PickupFromTable splits them back off
-                ' as the last two characters.
-                tempText = TextBox1.Text.Replace(ControlChars.CrLf, vbTab)
+                ' Line breaks (CR LF, or the LF that Mono's text box gives) become tabs so the
+                ' entry fits on one line of the file. The timer minutes are appended with no
+                ' separator, and PickupFromTable splits them back off as the last two characters.
+                tempText = TextBox1.Text.Replace(ControlChars.CrLf, vbTab).Replace(vbLf, vbTab)
                 hashTable.Item(keyString) = tempText & cboタイマー.Text
             Else
-                tempText = TextBox1.Text.Replace(ControlChars.CrLf, vbTab)
+                tempText = TextBox1.Text.Replace(ControlChars.CrLf, vbTab).Replace(vbLf, vbTab)
                 hashTable.Item(keyString) = tempText
 
             End If
@@ -675,8 +677,6 @@ Public Class Calendar
                 'それ以外の時、月曜日は赤色にする
                 If curDateCalendar.DayOfWeek = DayOfWeek.Monday Then
                     lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.Tomato
-                Else
-                    lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
                 End If
             End If
 

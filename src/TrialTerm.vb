@@ -88,37 +88,17 @@ Public Class TrialTerm
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim dat As Date = Date.Today
-        ' A "." at position 6 means the month is one digit at position 5, so "/0" pads it.
-        ' Otherwise the month is read from positions 5 to 6.
-        If Mid(TextBox1.Text, 6, 1) = "." Then
-            Dim str(4) As String
-            str(0) = CDbl(Mid(TextBox1.Text, 2, 2)) + 1988
-            str(1) = "/0"
-            str(2) = Mid(TextBox1.Text, 5, 1)
-            str(3) = "/"
-            str(4) = Strings.Right(TextBox1.Text, 2)
-            Dim dat2 As Date = DateValue(String.Concat(str))
-            ' Once the date has passed, End closes the whole application, not only this form.
-            If dat > dat2 Then
-                End
-            Else
-                Me.Hide()
-                Calendar.Show()
-            End If
+        ' TextBox1 holds the end date as VB6.Format wrote it, such as "R9.1.15": the era initial
+        ' (M, T, S, H, R are eras 1 to 5), then the era year, month and day.
+        Dim str() As String = Mid(TextBox1.Text, 2).Split("."c)
+        Dim dat2 As Date = New System.Globalization.JapaneseCalendar().ToDateTime(CInt(str(0)), CInt(str(1)), _
+            CInt(str(2)), 0, 0, 0, 0, InStr("MTSHR", Strings.Left(TextBox1.Text, 1)))
+        ' Once the date has passed, End closes the whole application, not only this form.
+        If dat > dat2 Then
+            End
         Else
-            Dim str2(4) As String
-            str2(0) = CDbl(Mid(TextBox1.Text, 2, 2)) + 1988
-            str2(1) = "/"
-            str2(2) = Mid(TextBox1.Text, 5, 2)
-            str2(3) = "/"
-            str2(4) = Strings.Right(TextBox1.Text, 2)
-            Dim dat2 As Date = DateValue(String.Concat(str2))
-            If dat > dat2 Then
-                End
-            Else
-                Me.Hide()
-                Calendar.Show()
-            End If
+            Me.Hide()
+            Calendar.Show()
         End If
 
     End Sub
