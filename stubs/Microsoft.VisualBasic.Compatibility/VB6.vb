@@ -1,8 +1,6 @@
 ' Stand-in for Microsoft.VisualBasic.Compatibility (the VB6 compatibility library), which is not to
 ' be had here. It holds only the member that MyScheduleTrial calls, VB6.Format, for the Japanese
 ' era date style "ge.m.d" that TrialTerm uses.
-Imports System.Globalization
-
 Namespace Microsoft.VisualBasic.Compatibility
     Public Module VB6
         ''' <summary>
@@ -12,7 +10,7 @@ Namespace Microsoft.VisualBasic.Compatibility
         ''' </summary>
         Public Function Format(ByVal Expression As Object, ByVal Style As String) As String
             Dim d As Date = CDate(Expression)
-            Dim jc As New JapaneseCalendar
+            Dim jc As New Globalization.JapaneseCalendar
             Dim sb As New Text.StringBuilder
             For Each c As Char In Style
                 Select Case c

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Threading
-Imports MyScheduleTrial
-
 Public Class CalendarTests
     Implements IDisposable
 
@@ -16,34 +12,49 @@ Public Class CalendarTests
         Return d.ToString("yyyyMMdd")
     End Function
 
+    Private Function ThisMonth(n As Integer) As Date
+        Return New Date(today.Year, today.Month, n)
+    End Function
+
     Private Function Day(cal As Calendar, n As Integer) As Label
         Return cal.Controls.OfType(Of Label)().Single(Function(l) l.Tag IsNot Nothing AndAlso l.Visible AndAlso l.Text = n.ToString())
     End Function
 
-    Private Function ClickDay(cal As Calendar, n As Integer) As Label
-        Raise(Day(cal, n), "OnClick")
-        Return Day(cal, n)
+    Private Function Header(cal As Calendar) As Label
+        Return cal.Controls.OfType(Of Label)().Single(Function(l) l.Text.Contains("."))
     End Function
+
+    Private Sub ClickDay(cal As Calendar, n As Integer)
+        Raise(Day(cal, n), "OnClick")
+    End Sub
+
+    ''' <summary>Clicks the day, then 入力.</summary>
+    Private Sub EditDay(cal As Calendar, n As Integer)
+        ClickDay(cal, n)
+        cal.cmd保存.PerformClick()
+    End Sub
 
     Private Function Diary() As String()
         Return File.ReadAllLines(DataFile("diary.txt"))
     End Function
 
-    ''' <summary>Clicks the note box, picks an entry (or none) in the work-table dialog and closes it.</summary>
+    ''' <summary>Clicks the note box, picks an entry in the work-table dialog and closes it with OK or Cancel.</summary>
     Private Sub ChooseWork(cal As Calendar, pick As Func(Of WorkingTableDialog1, RadioButton), ok As Boolean)
-        Dim dialog = Forms.WorkingTableDialog1
+        Dim dialog = Forms.WorkingTableDialog1, shown = False
         AddHandler dialog.Shown, Sub()
+                                     shown = True
                                      pick(dialog).Checked = True
                                      If ok Then dialog.OK_Button.PerformClick() Else dialog.Cancel_Button.PerformClick()
                                  End Sub
         Raise(cal.TextBox1, "OnClick")
         Forms.WorkingTableDialog1 = Nothing
+        Assert.True(shown)
     End Sub
 
     <Fact>
     Public Sub Opening_ShowsTodaysMonthAndNote()
         Dim cal = OpenCalendar(Key(today) & ",会議 14:3010")
-        Assert.Equal("H" & (today.Year - 1988) & "." & today.ToString("MM"), cal.Controls.OfType(Of Label)().First(Function(l) l.Text.StartsWith("H")).Text)
+        Assert.Equal("H" & (today.Year - 1988) & "." & today.ToString("MM"), Header(cal).Text)
         Assert.Equal(BorderStyle.FixedSingle, Day(cal, today.Day).BorderStyle)
         Assert.Contains(Day(cal, today.Day).ForeColor, {Color.Red, Color.Tomato})
         If today.Day <> firstSunday Then Assert.Equal(Color.Tomato, Day(cal, firstSunday).ForeColor)
@@ -55,37 +66,34 @@ Public Class CalendarTests
     Public Sub MonthButtons_SaveTheNoteAndColourTheNewMonth()
         Dim jan As New Date(today.Year + 1, 1, 1)
         Dim janSunday = 1 + (7 - jan.DayOfWeek) Mod 7
-        Dim cal = OpenCalendar(Key(jan.AddDays(janSunday - 1)) & ",出勤", Key(jan.AddDays(19)) & ",有給休暇", Key(jan.AddDays(20)) & ",出勤")
-        ClickDay(cal, 1)
-        cal.cmd保存.PerformClick()
+        Dim cal = OpenCalendar(Key(jan.AddDays(janSunday - 1)) & ",出勤", Key(jan.AddDays(19)) & ",有給休暇")
+        EditDay(cal, 1)
         cal.TextBox1.Text = "メモ"
-        Dim nextMonth = cal.Controls.OfType(Of Label)().Single(Function(l) l.Text = ">>")
         For i = today.Month To 12
-            Raise(nextMonth, "OnClick")
+            Raise(cal.Controls.OfType(Of Label)().Single(Function(l) l.Text = ">>"), "OnClick")
         Next
-        Assert.Contains(Key(New Date(today.Year, today.Month, 1)) & ",メモ", Diary())
-        Assert.Equal("H" & (jan.Year - 1988) & ".01", cal.Controls.OfType(Of Label)().First(Function(l) l.Text.StartsWith("H")).Text)
+        Assert.Contains(Key(ThisMonth(1)) & ",メモ", Diary())
+        Assert.Equal("H" & (jan.Year - 1988) & ".01", Header(cal).Text)
         Assert.Equal(Color.Tomato, Day(cal, 1).ForeColor)
         Assert.Equal(Color.SteelBlue, Day(cal, janSunday).ForeColor)
         Assert.Equal(Color.Tomato, Day(cal, 20).ForeColor)
         Raise(cal.Controls.OfType(Of Label)().Single(Function(l) l.Text = "<<"), "OnClick")
-        Assert.Equal("H" & (today.Year - 1988) & ".12", cal.Controls.OfType(Of Label)().First(Function(l) l.Text.StartsWith("H")).Text)
+        Assert.Equal("H" & (today.Year - 1988) & ".12", Header(cal).Text)
     End Sub
 
     <Fact>
     Public Sub DoubleClick_TogglesEraAndWesternYear()
         Dim cal = OpenCalendar()
-        Dim header = cal.Controls.OfType(Of Label)().First(Function(l) l.Text.StartsWith("H"))
         Raise(cal, "OnDoubleClick")
-        Assert.Equal(today.ToString("yyyy.MM"), header.Text)
+        Assert.Equal(today.ToString("yyyy.MM"), Header(cal).Text)
         Raise(cal, "OnDoubleClick")
-        Assert.Equal("H" & (today.Year - 1988) & "." & today.ToString("MM"), header.Text)
+        Assert.Equal("H" & (today.Year - 1988) & "." & today.ToString("MM"), Header(cal).Text)
     End Sub
 
     <Fact>
     Public Sub ClickingADay_ShowsItsNoteAndSavesTheOneLeft()
         Dim tuesday = firstSunday + 2, wednesday = firstSunday + 3
-        Dim cal = OpenCalendar(Key(New Date(today.Year, today.Month, wednesday)) & ",会議 14:3010")
+        Dim cal = OpenCalendar(Key(ThisMonth(wednesday)) & ",会議 14:3010")
         ClickDay(cal, wednesday)
         Assert.Equal(298, cal.Width)
         Assert.Equal("会議 14:30", cal.TextBox1.Text)
@@ -93,7 +101,7 @@ Public Class CalendarTests
         cal.cmd保存.PerformClick()
         cal.TextBox1.Text = "休"
         ClickDay(cal, tuesday)
-        Assert.Equal(today.ToString("MM") & "/" & tuesday.ToString("00"), cal.TextBox1.Text)
+        Assert.Equal(ThisMonth(tuesday).ToString("MM/dd"), cal.TextBox1.Text)
         Assert.Equal(Color.Tomato, Day(cal, wednesday).ForeColor)
     End Sub
 
@@ -101,30 +109,26 @@ Public Class CalendarTests
     Public Sub InputThenSave_WritesTheNoteAndEmptyRemovesIt()
         Dim wednesday = firstSunday + 3
         Dim cal = OpenCalendar()
-        ClickDay(cal, wednesday)
-        cal.cmd保存.PerformClick()
+        EditDay(cal, wednesday)
         Assert.False(cal.TextBox1.ReadOnly)
         Assert.Equal(298, cal.Width)
         cal.TextBox1.Text = "春分" & vbLf & "旅行"
         cal.cboタイマー.Text = "15"
         cal.cmd保存.PerformClick()
-        Dim k = Key(New Date(today.Year, today.Month, wednesday))
-        Assert.Contains(k & ",春分" & vbTab & "旅行15", Diary())
+        Assert.Contains(Key(ThisMonth(wednesday)) & ",春分" & vbTab & "旅行15", Diary())
         Assert.Equal(Color.Tomato, Day(cal, wednesday).ForeColor)
         Assert.Equal(186, cal.Width)
 
-        ClickDay(cal, wednesday)
-        cal.cmd保存.PerformClick()
+        EditDay(cal, wednesday)
         cal.TextBox1.Text = ""
         cal.cmd保存.PerformClick()
-        Assert.DoesNotContain(Diary(), Function(l) l.StartsWith(k))
+        Assert.DoesNotContain(Diary(), Function(l) l.StartsWith(Key(ThisMonth(wednesday))))
     End Sub
 
     <Fact>
     Public Sub DeleteCutsTheSelectionAndCloseShrinks()
         Dim cal = OpenCalendar()
-        ClickDay(cal, firstSunday)
-        cal.cmd保存.PerformClick()
+        EditDay(cal, firstSunday)
         cal.TextBox1.Select(0, 3)
         cal.cmd削除.PerformClick()
         Assert.Equal(firstSunday.ToString("00"), cal.TextBox1.Text)
@@ -138,8 +142,7 @@ Public Class CalendarTests
         Dim now = Date.Now
         Dim minutes = Math.Min(10, 59 - now.Minute)
         Dim cal = OpenCalendar()
-        ClickDay(cal, today.Day)
-        cal.cmd保存.PerformClick()
+        EditDay(cal, today.Day)
         cal.cboタイマー.Text = minutes.ToString("00")
         cal.TextBox1.Text = today.ToString("MM/dd") & " 会議 " & now.AddHours(If(now.Hour < 23, 1, -1)).AddMinutes(minutes).ToString("HH:mm")
         Raise(cal.Timer1, "OnTick")
@@ -158,31 +161,28 @@ Public Class CalendarTests
     <Fact>
     Public Sub Closing_SavesTheNoteBeingEdited()
         Dim cal = OpenCalendar()
-        ClickDay(cal, firstSunday)
-        cal.cmd保存.PerformClick()
+        EditDay(cal, firstSunday)
         cal.TextBox1.Text = "買い物"
         cal.Close()
-        Assert.Contains(Key(New Date(today.Year, today.Month, firstSunday)) & ",買い物", Diary())
+        Assert.Contains(Key(ThisMonth(firstSunday)) & ",買い物", Diary())
     End Sub
 
     <Fact>
     Public Sub WorkTable_AppendsTheEntryThatSaveColours()
-        Dim tuesday = firstSunday + 2
         Dim cal = OpenCalendar()
         ClickDay(cal, firstSunday)
         ChooseWork(cal, Function(d) d.RadioButton1, True)
         cal.cmd保存.PerformClick()
-        Dim sunday = New Date(today.Year, today.Month, firstSunday)
-        Assert.Contains(Key(sunday) & "," & sunday.ToString("MM/dd") & " 出勤", Diary())
+        Assert.Contains(Key(ThisMonth(firstSunday)) & "," & ThisMonth(firstSunday).ToString("MM/dd") & " 出勤", Diary())
         Assert.Equal(Color.SteelBlue, Day(cal, firstSunday).ForeColor)
 
-        ClickDay(cal, tuesday)
+        ClickDay(cal, firstSunday + 2)
         ChooseWork(cal, Function(d) d.RadioButton2, True)
         cal.cmd保存.PerformClick()
-        Assert.Equal(Color.Tomato, Day(cal, tuesday).ForeColor)
+        Assert.Equal(Color.Tomato, Day(cal, firstSunday + 2).ForeColor)
 
-        ClickDay(cal, tuesday)
+        ClickDay(cal, firstSunday + 1)
         ChooseWork(cal, Function(d) d.RadioButton1, False)
-        Assert.Equal(today.ToString("MM") & "/" & tuesday.ToString("00") & " 休", cal.TextBox1.Text)
+        Assert.Equal(ThisMonth(firstSunday + 1).ToString("MM/dd"), cal.TextBox1.Text)
     End Sub
 End Class

@@ -1,12 +1,7 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Text
-Imports MyScheduleTrial
-
 ''' <summary>
 ''' Opens the program's forms as the program joins them (My.Forms, the trial window's OK), on the
 ''' scratch data folder that tests/run sets. Run as a program, it is the child process of
-''' TrialTermTests.Expired.
+''' TrialTermTests.Expired_AsksForPurchaseAndOkEndsTheProgram.
 ''' </summary>
 Public Module Program
     Friend ReadOnly Property Forms As Global.MyScheduleTrial.My.MyProject.MyForms
@@ -57,7 +52,7 @@ Public Module Program
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
-    ' OK on an expired trial must end the program: End exits with 0, going on returns 1.
+    ' The child process: OK on an expired trial must end the program (End exits with 0).
     Public Function Main() As Integer
         OpenTrial(Date.Today.AddDays(-1)).Button1.PerformClick()
         Return 1

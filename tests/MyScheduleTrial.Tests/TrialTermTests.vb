@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Text
-Imports Microsoft.VisualBasic.Compatibility
-
 Public Class TrialTermTests
     Implements IDisposable
 
