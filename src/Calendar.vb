@@ -53,8 +53,8 @@ Public Class Calendar
                     MessageBoxButtons.YesNo)
             If ret <> Windows.Forms.DialogResult.Yes Then e.Cancel = True
         End If
-        ' An open edit is saved even when closing is cancelled above.
-        If TextBox1.ReadOnly = False Then QuitDiary()
+        ' An open edit is saved, unless the user was asked above whether to close without saving.
+        If TextBox1.ReadOnly = False And Not textIsDirty Then QuitDiary()
     End Sub
 
     ' Me:calendar起動時に行う処理
@@ -80,6 +80,7 @@ Public Class Calendar
         Catch ex As Exception
             MessageBox.Show("ファイルが作成できません", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.Close()
+            Exit Sub
         End Try
 
         ReadFromCSV()
@@ -245,17 +246,17 @@ Public Class Calendar
                     End If
                     '2月
                     If DayCount = 11 And currentMonth = 2 Then .ForeColor = Color.Tomato
-                    ' Weekday returns 1 for Sunday, so this marks the cell after the current one
-                    ' when that fixed date falls on a Sunday.
-                    If Weekday(CDate(CurrentYear & "/2/11")) = 1 Then lblDays(i + 1).ForeColor = Color.Tomato
+                    ' Weekday returns 1 for Sunday, so this marks the day after that fixed date
+                    ' when the date falls on a Sunday.
+                    If DayCount = 12 And currentMonth = 2 And Weekday(CDate(CurrentYear & "/2/11")) = 1 Then .ForeColor = Color.Tomato
                     '4月29日
                     If DayCount = 29 And currentMonth = 4 Then .ForeColor = Color.Tomato
-                    If Weekday(CDate(CurrentYear & "/4/29")) = 1 Then lblDays(i + 1).ForeColor = Color.Tomato
+                    If DayCount = 30 And currentMonth = 4 And Weekday(CDate(CurrentYear & "/4/29")) = 1 Then .ForeColor = Color.Tomato
                     '5月
                     If DayCount = 3 And currentMonth = 5 Then .ForeColor = Color.Tomato
                     If DayCount = 4 And currentMonth = 5 Then .ForeColor = Color.Tomato
                     If DayCount = 5 And currentMonth = 5 Then .ForeColor = Color.Tomato
-                    If Weekday(CDate(CurrentYear & "/5/5")) = 1 Then lblDays(i + 1).ForeColor = Color.Tomato
+                    If DayCount = 6 And currentMonth = 5 And Weekday(CDate(CurrentYear & "/5/5")) = 1 Then .ForeColor = Color.Tomato
                     '7月
                     If DayCount = 21 And currentMonth = 7 Then .ForeColor = Color.Tomato
                     Dim DATE2 As Date = CDate(CurrentYear & "/" & currentMonth & "/1")
@@ -281,13 +282,13 @@ Public Class Calendar
                     End If
                     '11月3日
                     If DayCount = 3 And currentMonth = 11 Then .ForeColor = Color.Tomato
-                    If Weekday(CDate(CurrentYear & "/11/3")) = 1 Then lblDays(i + 1).ForeColor = Color.Tomato
+                    If DayCount = 4 And currentMonth = 11 And Weekday(CDate(CurrentYear & "/11/3")) = 1 Then .ForeColor = Color.Tomato
                     '11月24日勤労感謝の日
                     If DayCount = 24 And currentMonth = 11 Then .ForeColor = Color.Tomato
-                    If Weekday(CDate(CurrentYear & "/11/24")) = 1 Then lblDays(i + 1).ForeColor = Color.MistyRose
+                    If DayCount = 25 And currentMonth = 11 And Weekday(CDate(CurrentYear & "/11/24")) = 1 Then .ForeColor = Color.Tomato
                     '12月天皇誕生日
                     If DayCount = 23 And currentMonth = 12 Then .ForeColor = Color.Tomato
-                    If Weekday(CDate(CurrentYear & "/12/23")) = 1 Then lblDays(i + 1).ForeColor = Color.Tomato
+                    If DayCount = 24 And currentMonth = 12 And Weekday(CDate(CurrentYear & "/12/23")) = 1 Then .ForeColor = Color.Tomato
 
                     .BorderStyle = BorderStyle.None
                     .Visible = True
@@ -314,8 +315,8 @@ Public Class Calendar
 
         ' Must run before currentDay is reassigned below, because SaveDiary stores the text under
         ' the key built from currentDay. Run later, the old note would be filed under the clicked
-        ' day.
-        QuitDiary() 'diaryTextBoxを非表示にする
+        ' day. Only a note being edited is saved, so a shown "MM/dd" is not.
+        If TextBox1.ReadOnly = False Then QuitDiary() 'diaryTextBoxを非表示にする
         'カレンダーの左側の始まりの曜日は日曜
         '月初めの曜日番号、月の日数、選択された曜日ラベルコントロール、選択された部分の日付を取得
         Dim dtThisMonth As New Date(CurrentYear, currentMonth, 1)
@@ -349,9 +350,9 @@ Public Class Calendar
         Dim i As Integer
         Dim curDateCalendar As Date
 
-        ' Saves the note of the day being left before the month changes, since SaveDiary keys by
-        ' CurrentYear, currentMonth and currentDay.
-        QuitDiary()
+        ' Saves the note being edited on the day being left before the month changes, since
+        ' SaveDiary keys by CurrentYear, currentMonth and currentDay.
+        If TextBox1.ReadOnly = False Then QuitDiary()
         curDateCalendar = New Date(CurrentYear, currentMonth, currentDay)
         ' DateAdd clamps the day to the length of the target month, so 31 March minus one month
         ' gives 28 or 29 February and currentDay stays valid.
@@ -368,7 +369,7 @@ Public Class Calendar
 
         ' The two-digit month text is compared with an integer, so VB compares them as numbers and
         ' "05" equals 5.
-        If (Microsoft.VisualBasic.Right(lblYearMonth.Text, 2) = dtToday.Month) Then
+        If (Microsoft.VisualBasic.Right(lblYearMonth.Text, 2) = dtToday.Month) And CurrentYear = dtToday.Year Then
             lblDays(dtToday.Day + StartDayOfWeek - 1).BorderStyle = BorderStyle.FixedSingle
             lblDays(curPositionCalendar).BorderStyle = BorderStyle.None
         Else
@@ -381,7 +382,7 @@ Public Class Calendar
     Private Sub lblNextNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim curDateCalendar As Date
 
-        QuitDiary()
+        If TextBox1.ReadOnly = False Then QuitDiary()
         curDateCalendar = New Date(CurrentYear, currentMonth, currentDay)
         curDateCalendar = DateAdd(DateInterval.Month, 1, curDateCalendar)
         CurrentYear = curDateCalendar.Year
@@ -394,7 +395,7 @@ Public Class Calendar
         Dim StartDayOfWeek As Integer = CInt(dtThisMonth.DayOfWeek)
         Dim dtToday As Date = Date.Today
 
-        If Microsoft.VisualBasic.Right(lblYearMonth.Text, 2) = dtToday.Month Then
+        If Microsoft.VisualBasic.Right(lblYearMonth.Text, 2) = dtToday.Month And CurrentYear = dtToday.Year Then
             lblDays(dtToday.Day + StartDayOfWeek - 1).BorderStyle = _
                 BorderStyle.FixedSingle
             lblDays(curPositionCalendar).BorderStyle = BorderStyle.None
@@ -449,9 +450,10 @@ Public Class Calendar
         If InStr(TextBox1.Text, ":") > 0 Then
             ' The alarm key is the shown day as yyyyMMdd plus the two characters before and after
             ' the first ":" in the note. For example, "会議 14:30" on 12 May 2012 gives
-            ' "201205121430". Only the first time in a note is ever used.
+            ' "201205121430". Only the first time in a note is ever used. The two spaces put before
+            ' the note keep a ":" that is its first or second character, as in "9:30", in reach.
             Dim nextKey As String = CurrentYear.ToString("0000") + currentMonth.ToString("00") + _
-                                currentDay.ToString("00") + Mid(TextBox1.Text, InStr(TextBox1.Text, ":") - 2, 2) + _
+                                currentDay.ToString("00") + Mid("  " & TextBox1.Text, InStr(TextBox1.Text, ":"), 2) + _
                                 Mid(TextBox1.Text, InStr(TextBox1.Text, ":") + 1, 2)
             If nextKey <> "" Then
                 If Len(TextBox1.Text) >= 11 Then
@@ -459,8 +461,11 @@ Public Class Calendar
                     ' below also requires the shown year, month and day to equal that date, so the
                     ' beep can only fire while today is the selected day. With "14:30" and a timer
                     ' of "10", prevDate is 14:20 and the beep sounds during that minute of that hour.
-                    Dim nextDate As New Date(timeNow.Year, timeNow.Month, timeNow.Day, _
-                               CInt(Mid(nextKey, 9, 2)), CInt(Mid(nextKey, 11, 2)), 0)
+                    ' A ":" with no time around it, such as "メモ: x" or a "14:" still being typed,
+                    ' gives no alarm.
+                    Dim nextDate As Date
+                    If Not Date.TryParseExact(Mid(nextKey, 9, 2) & ":" & Mid(nextKey, 11, 2), "H:m", _
+                        Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AllowWhiteSpaces, nextDate) Then Exit Sub
                     ' Val gives 0 for an empty timer, so the beep then falls on the note's own
                     ' time; "05" gives 5.
                     Dim minutePrevSetting As Integer = CInt(Val(cboタイマー.Text))
@@ -468,8 +473,9 @@ Public Class Calendar
                     If prevDate.Year = CurrentYear And prevDate.Month = currentMonth And _
                         prevDate.Day = currentDay And prevDate.Hour = timeNow.Hour _
                         And prevDate.Minute = minuteNow Then
-                        ' isBeep stops repeat beeps on later ticks. It is cleared only when the
-                        ' note text becomes shorter than 11 characters.
+                        ' isBeep stops repeat beeps on later ticks of that minute. It is cleared
+                        ' once the minute has passed, or when the note becomes shorter than 11
+                        ' characters.
                         If Not isBeep Then
                             isBeep = True
                             For i As Integer = 1 To 3
@@ -479,6 +485,8 @@ Public Class Calendar
                                 Thread.Sleep(1500)
                             Next i
                         End If
+                    Else
+                        isBeep = False
                     End If
                 Else
                     isBeep = False
@@ -555,10 +563,10 @@ Public Class Calendar
             If Microsoft.VisualBasic.Len(hashTable.Item(tmpKey)) > 5 And _
                IsNumeric(Microsoft.VisualBasic.Right(hashTable.Item(tmpKey), 2)) Then
                 TextBox1.Text = Microsoft.VisualBasic.Left(hashTable.Item(tmpKey), _
-                                            Microsoft.VisualBasic.Len(hashTable.Item(tmpKey)) - 2)
+                                            Microsoft.VisualBasic.Len(hashTable.Item(tmpKey)) - 2).Replace(vbTab, vbCrLf)
                 cboタイマー.Text = Microsoft.VisualBasic.Right(hashTable.Item(tmpKey), 2)
             Else
-                TextBox1.Text = hashTable.Item(tmpKey)
+                TextBox1.Text = hashTable.Item(tmpKey).Replace(vbTab, vbCrLf)
                 cboタイマー.Text = ""
             End If
         End If
@@ -657,6 +665,9 @@ Public Class Calendar
                 hashTable.Item(keyString) = tempText & cboタイマー.Text
             Else
                 tempText = TextBox1.Text.Replace(ControlChars.CrLf, vbTab).Replace(vbLf, vbTab)
+                ' A note that PickupFromTable would split, as it ends in two digits, gets the timer
+                ' "00", so "会議 14:30" keeps its "30".
+                If Len(tempText) > 5 And IsNumeric(Microsoft.VisualBasic.Right(tempText, 2)) Then tempText &= "00"
                 hashTable.Item(keyString) = tempText
 
             End If

@@ -120,6 +120,11 @@ Public Class CalendarTests
         Assert.Equal(186, cal.Width)
 
         EditDay(cal, wednesday)
+        cal.TextBox1.Text = "会議 14:30"
+        cal.cboタイマー.Text = ""
+        cal.cmd保存.PerformClick()
+        EditDay(cal, wednesday)
+        Assert.Equal("会議 14:30", cal.TextBox1.Text)
         cal.TextBox1.Text = ""
         cal.cmd保存.PerformClick()
         Assert.DoesNotContain(Diary(), Function(l) l.StartsWith(Key(ThisMonth(wednesday))))
@@ -137,25 +142,38 @@ Public Class CalendarTests
     End Sub
 
     <Fact>
-    Public Sub Alarm_BeepsOnceAtTheTimerMinuteOfTheNotesHour()
-        If Date.Now.Second > 50 Then Thread.Sleep((61 - Date.Now.Second) * 1000)
+    Public Sub Alarm_BeepsOnceAtTheTimerMinuteEachTimeItIsDue()
+        If Date.Now.Second > 40 Then Thread.Sleep((61 - Date.Now.Second) * 1000)
         Dim now = Date.Now
-        Dim minutes = Math.Min(10, 59 - now.Minute)
+        ' A note at the next full hour, so the timer's minute lies in the hour before (in the
+        ' day's last hour, a note at 23:59).
+        Dim minutes = If(now.Hour < 23, 60 - now.Minute, 59 - now.Minute)
         Dim cal = OpenCalendar()
         EditDay(cal, today.Day)
         cal.cboタイマー.Text = minutes.ToString("00")
-        cal.TextBox1.Text = today.ToString("MM/dd") & " 会議 " & now.AddHours(If(now.Hour < 23, 1, -1)).AddMinutes(minutes).ToString("HH:mm")
-        Raise(cal.Timer1, "OnTick")
-        Assert.False(Field(cal, "isBeep"))
-
-        cal.TextBox1.Text = today.ToString("MM/dd") & " 会議 " & now.AddMinutes(minutes).ToString("HH:mm")
+        Dim due = today.ToString("MM/dd") & " 会議 " & now.AddMinutes(minutes).ToString("HH:mm")
+        cal.TextBox1.Text = due
         Dim watch = Stopwatch.StartNew()
         Raise(cal.Timer1, "OnTick")
-        Assert.True(Field(cal, "isBeep"))
         Assert.True(watch.ElapsedMilliseconds >= 4000)
         watch.Restart()
         Raise(cal.Timer1, "OnTick")
         Assert.True(watch.ElapsedMilliseconds < 1000)
+
+        cal.TextBox1.Text = today.ToString("MM/dd") & " 会議 " & now.AddHours(If(now.Hour < 23, 1, -1)).AddMinutes(minutes).ToString("HH:mm")
+        Raise(cal.Timer1, "OnTick")
+        Assert.False(Field(cal, "isBeep"))
+        cal.TextBox1.Text = due
+        watch.Restart()
+        Raise(cal.Timer1, "OnTick")
+        Assert.True(watch.ElapsedMilliseconds >= 4000)
+
+        ' A ":" that is the note's second character, or one with no time after it as while
+        ' typing, stops no tick.
+        For Each note In {"9:30 " & today.ToString("MM/dd") & " 会議", today.ToString("MM/dd") & " 会議 14:"}
+            cal.TextBox1.Text = note
+            Raise(cal.Timer1, "OnTick")
+        Next
     End Sub
 
     <Fact>
