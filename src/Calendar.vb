@@ -92,7 +92,7 @@ Public Class Calendar
 
     'カレンダー作成時の処理
     Private Sub AddCalendarControls()
-        Dim lblDay As Label, lblPrevMonth As Label, lblNextNext As Label
+        Dim lblDay As Label, lblPrevMonth As Label, lblNextMonth As Label
         Dim lblDow(7) As Label
         Dim DOWstr() As String = {"日", "月", "火", "水", "木", "金", "土"}
         Dim blank As Integer = 5 '曜日ラベル前の空白ピクセル
@@ -141,8 +141,8 @@ Public Class Calendar
         Controls.Add(lblPrevMonth)
         AddHandler lblPrevMonth.Click, New System.EventHandler(AddressOf Me.lblPrevMonth_Click)
         '次月へ進むラベル
-        lblNextNext = New Label
-        With lblNextNext
+        lblNextMonth = New Label
+        With lblNextMonth
             .Text = ">>"
             .Font = fntHeader
             .ForeColor = colHeader
@@ -154,8 +154,8 @@ Public Class Calendar
             .Location = New System.Drawing.Point(blank + labelWidth * 6, topHeight)
             .Cursor = Cursors.PanEast
         End With
-        Controls.Add(lblNextNext)
-        AddHandler lblNextNext.Click, New System.EventHandler(AddressOf Me.lblNextNext_Click)
+        Controls.Add(lblNextMonth)
+        AddHandler lblNextMonth.Click, New System.EventHandler(AddressOf Me.lblNextMonth_Click)
         '曜日ラベル
         For i = 0 To 6
             lblDow(i) = New Label
@@ -379,7 +379,7 @@ Public Class Calendar
     End Sub
 
     '次月へ進むラベルクリック
-    Private Sub lblNextNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblNextMonth_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim curDateCalendar As Date
 
         If TextBox1.ReadOnly = False Then QuitDiary()
