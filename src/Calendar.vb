@@ -92,7 +92,7 @@ Public Class Calendar
 
     'カレンダー作成時の処理
     Private Sub AddCalendarControls()
-        Dim lblDay As Label, lblPrevMonth As Label, lblNextMonth As Label
+        Dim lblPrevMonth As Label, lblNextMonth As Label
         Dim lblDow(7) As Label
         Dim DOWstr() As String = {"日", "月", "火", "水", "木", "金", "土"}
         Dim blank As Integer = 5 '曜日ラベル前の空白ピクセル
@@ -132,8 +132,6 @@ Public Class Calendar
             .ForeColor = colHeader
             .Width = labelWidth
             .Height = labelHeight
-            .Width = labelWidth
-            .Height = labelHeight
             .TextAlign = ContentAlignment.MiddleCenter
             .Location = New System.Drawing.Point(blank, topHeight)
             .Cursor = Cursors.PanWest
@@ -146,8 +144,6 @@ Public Class Calendar
             .Text = ">>"
             .Font = fntHeader
             .ForeColor = colHeader
-            .Width = labelWidth
-            .Height = labelHeight
             .Width = labelWidth
             .Height = labelHeight
             .TextAlign = ContentAlignment.MiddleCenter
@@ -347,7 +343,6 @@ Public Class Calendar
 
     '前月に戻るラベルクリック
     Private Sub lblPrevMonth_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim i As Integer
         Dim curDateCalendar As Date
 
         ' Saves the note being edited on the day being left before the month changes, since
