@@ -642,14 +642,8 @@ Public Class Calendar
 
         If TextBox1.Text.Length = 0 Then
             '現在のkeyStringのハッシュテーブルを削除
-            Try
-                ' VB adds the "00" string and the integers numerically, so the index is day +
-                ' StartDayOfWeek - 1. For example, day 12 in a month starting on Tuesday (2) is
-                ' cell 13.
-                lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
-                hashTable.Remove(keyString)
-            Finally
-            End Try
+            lblDays(currentDay + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
+            hashTable.Remove(keyString)
         Else
             Dim tempText As String
             If cboタイマー.Text <> "" Then
@@ -669,20 +663,20 @@ Public Class Calendar
             '選択した日付ラベルの色を更新
             If TextBox1.Text Like "*休" Or TextBox1.Text Like "休*" Or TextBox1.Text Like "*休*" Or _
                 TextBox1.Text Like "*春分*" Or TextBox1.Text Like "*秋分*" Then
-                lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.Tomato
+                lblDays(currentDay + StartDayOfWeek - 1).ForeColor = Color.Tomato
             Else
-                lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
+                lblDays(currentDay + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
             End If
 
             If TextBox1.Text Like "*出勤" Then
                 '出勤の時、日曜日は青色にする
                 If curDateCalendar.DayOfWeek = DayOfWeek.Sunday Then
-                    lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
+                    lblDays(currentDay + StartDayOfWeek - 1).ForeColor = Color.SteelBlue
                 End If
             Else
                 'それ以外の時、月曜日は赤色にする
                 If curDateCalendar.DayOfWeek = DayOfWeek.Monday Then
-                    lblDays(currentDay.ToString("00") + StartDayOfWeek - 1).ForeColor = Color.Tomato
+                    lblDays(currentDay + StartDayOfWeek - 1).ForeColor = Color.Tomato
                 End If
             End If
 
