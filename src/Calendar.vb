@@ -212,7 +212,7 @@ Public Class Calendar
         DayCount = 0
         ' The Heisei year is CurrentYear - 1988, so 2012 shows "H24.05". Other code reads the
         ' month back with Right(…, 2), so this text must keep ending in the two-digit month.
-        lblYearMonth.Text = "H" + ((Val(CurrentYear.ToString()) - 1988) & "." & currentMonth.ToString("00"))
+        lblYearMonth.Text = "H" + ((CurrentYear - 1988) & "." & currentMonth.ToString("00"))
         For i = 0 To 41
             With lblDays(i)
                 ' Cell i shows day i - StartDayOfWeek + 1; a month starting on Wednesday (3) puts
@@ -230,14 +230,13 @@ Public Class Calendar
                     '土日以外の祝日
                     '1月
                     If DayCount = 1 And currentMonth = 1 Then .ForeColor = Color.Tomato
-                    Dim DATE01 As Date = CDate(CurrentYear & "/" & currentMonth & "/1")
                     If DayCount = 14 And currentMonth = 1 Then .ForeColor = Color.Tomato
-                    If Val(currentMonth.ToString("00")) = 1 Then
+                    If currentMonth = 1 Then
                         Dim SEIJIN As Integer
                         ' Gives the day of the second Monday. With the 1st on a Tuesday (DayOfWeek
                         ' 2), (9 - 3) Mod 7 + 8 = 14. The +15 variants below give the third
                         ' Monday.
-                        SEIJIN = (9 - (DATE01.DayOfWeek + 1)) Mod 7 + 8
+                        SEIJIN = (9 - (dtThisMonth.DayOfWeek + 1)) Mod 7 + 8
                         If DayCount = SEIJIN Then .ForeColor = Color.Tomato
                     End If
                     '2月
@@ -255,25 +254,22 @@ Public Class Calendar
                     If DayCount = 6 And currentMonth = 5 And Weekday(CDate(CurrentYear & "/5/5")) = 1 Then .ForeColor = Color.Tomato
                     '7月
                     If DayCount = 21 And currentMonth = 7 Then .ForeColor = Color.Tomato
-                    Dim DATE2 As Date = CDate(CurrentYear & "/" & currentMonth & "/1")
-                    If Val(currentMonth.ToString("00")) = 7 Then
+                    If currentMonth = 7 Then
                         Dim UMINOHI As Integer
-                        UMINOHI = (9 - (DATE2.DayOfWeek + 1)) Mod 7 + 15
+                        UMINOHI = (9 - (dtThisMonth.DayOfWeek + 1)) Mod 7 + 15
                         If .Text = UMINOHI Then .ForeColor = Color.Tomato
                     End If
                     '9月
                     If DayCount = 15 And currentMonth = 9 Then .ForeColor = Color.Tomato
-                    Dim DATE3 As Date = CDate(CurrentYear & "/" & currentMonth & "/1")
-                    If Val(currentMonth.ToString("00")) = 9 Then
+                    If currentMonth = 9 Then
                         Dim KEIROU As Integer
-                        KEIROU = (9 - (DATE3.DayOfWeek + 1)) Mod 7 + 15
+                        KEIROU = (9 - (dtThisMonth.DayOfWeek + 1)) Mod 7 + 15
                         If .Text = KEIROU Then .ForeColor = Color.Tomato
                     End If
                     '10月
-                    Dim DATE4 As Date = CDate(CurrentYear & "/" & currentMonth & "/1")
-                    If Val(currentMonth.ToString()) = 10 Then
+                    If currentMonth = 10 Then
                         Dim TAIU As Integer
-                        TAIU = (9 - (DATE4.DayOfWeek + 1)) Mod 7 + 8
+                        TAIU = (9 - (dtThisMonth.DayOfWeek + 1)) Mod 7 + 8
                         If .Text = TAIU Then .ForeColor = Color.Tomato
                     End If
                     '11月3日
