@@ -432,11 +432,6 @@ Public Class Calendar
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         Dim timeNow As DateTime = System.DateTime.Now
         Dim minuteNow As Integer = timeNow.Minute
-        Dim secondsNow As Integer = timeNow.Second
-        Dim todayNow As New Date(CurrentYear, currentMonth, 1)
-
-        '表示しているカレンダーの月初めの曜日を取る
-        Dim StartDayOfWeek As Integer = CInt(todayNow.DayOfWeek)
 
         If InStr(TextBox1.Text, ":") > 0 Then
             ' The alarm key is the shown day as yyyyMMdd plus the two characters before and after
